@@ -68,7 +68,7 @@ Partial Class frmmain
     Friend WithEvents Panel4 As System.Windows.Forms.Panel
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
     Friend WithEvents toolbaropen As System.Windows.Forms.ToolBarButton
-    Friend WithEvents RTxtmessenge As System.Windows.Forms.RichTextBox
+    Friend WithEvents RTxtmessenge As conversationbox
     Friend WithEvents ToolBarsave As System.Windows.Forms.ToolBarButton
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
     Friend WithEvents ToolBarprint As System.Windows.Forms.ToolBarButton
@@ -160,7 +160,7 @@ Partial Class frmmain
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog
         Me.Button1 = New System.Windows.Forms.Button
-        Me.RTxtmessenge = New System.Windows.Forms.RichTextBox
+        Me.RTxtmessenge = New conversationbox
         Me.Txtcontacter = New System.Windows.Forms.TextBox
         Me.Label1 = New System.Windows.Forms.Label
         Me.Panel2 = New System.Windows.Forms.Panel

@@ -1,0 +1,3 @@
+Public Class Frmabout
+    Inherits System.Windows.Forms.Form
+End Class

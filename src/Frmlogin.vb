@@ -1,0 +1,3 @@
+Public Class Frmlogin
+    Inherits System.Windows.Forms.Form
+End Class

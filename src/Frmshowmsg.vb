@@ -1,0 +1,3 @@
+Public Class Frmshowmsg
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class frmoptions
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,123 @@
+Imports System.Reflection
+Imports System.Threading
+Imports Microsoft.Win32
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts the program once per test process as its Sub Main does, on a UI thread of its own, and
+''' answers its modal dialogs from another thread: a message box gets OK, or reply where it asks a
+''' question, and its text goes into shown; a file dialog gets filepath; another common dialog gets
+''' OK; any other new form (not frmmain) is handed to onform when that is set.
+''' </summary>
+Public Module App
+    Public Const settings As String = "software\dorsazo\LAN Messenger"
+    Public ReadOnly shown As New List(Of String)
+    Public atstart As String()
+    Public reply As DialogResult = DialogResult.Yes
+    Public filepath As String
+    Public onform As Action(Of Form)
+    Private main As frmmain
+    Private ReadOnly answered As New List(Of Form)
+    Private ReadOnly any As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+
+    ''' <summary>The main window, started with a clean settings key holding one remote contact, faraway at 127.0.0.2.</summary>
+    Public Function program() As frmmain
+        If main Is Nothing Then
+            Registry.CurrentUser.DeleteSubKeyTree(settings, False)
+            setting("interface", "skin")
+            setting("faraway", "127.0.0.2", "\remotelist")
+            Dim answerer As New Thread(AddressOf answer)
+            answerer.IsBackground = True
+            answerer.Start()
+            Dim uithread As New Thread(AddressOf mainmodule.Main)
+            uithread.IsBackground = True
+            uithread.SetApartmentState(ApartmentState.STA)
+            uithread.Start()
+            Assert.True(waitfor(Function() Application.OpenForms.OfType(Of frmmain).Any(Function(f) f.Visible), 30))
+            main = Application.OpenForms.OfType(Of frmmain).First()
+            atstart = messages()
+        End If
+        Return main
+    End Function
+
+    Public Sub setting(ByVal name As String, ByVal value As Object, Optional ByVal subkey As String = "")
+        Dim reg As New operatereg
+        reg.keyname = settings + subkey
+        reg.writereg(name, value)
+    End Sub
+
+    ''' <summary>Runs the action on the program's UI thread, and returns once it, with any modal dialog it opened, has ended.</summary>
+    Public Sub ui(ByVal action As Action)
+        main.Invoke(action)
+    End Sub
+
+    Public Function ui(Of T)(ByVal getter As Func(Of T)) As T
+        Return CType(main.Invoke(getter), T)
+    End Function
+
+    Public Function waitfor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 10) As Boolean
+        Dim ends As Date = Date.Now.AddSeconds(seconds)
+        While Date.Now < ends
+            If condition() Then Return True
+            Thread.Sleep(50)
+        End While
+        Return condition()
+    End Function
+
+    Public Function messages() As String()
+        SyncLock shown
+            Return shown.ToArray()
+        End SyncLock
+    End Function
+
+    ''' <summary>The conversation as the main window shows it.</summary>
+    Public Function conversation() As String
+        Return ui(Function() main.RTxtmessenge.Text)
+    End Function
+
+    Private Sub answer()
+        Do
+            Thread.Sleep(50)
+            Dim forms() As Form
+            Try
+                forms = Application.OpenForms.Cast(Of Form)().ToArray()
+            Catch
+                Continue Do
+            End Try
+            For Each f As Form In forms
+                If answered.Contains(f) OrElse TypeOf f Is frmmain OrElse Not f.IsHandleCreated OrElse Not f.Visible Then Continue For
+                Dim typename As String = f.GetType().Name
+                Dim handler As Action(Of Form) = onform
+                If typename = "MessageBoxForm" Then
+                    SyncLock shown
+                        shown.Add(CStr(f.GetType().GetField("msgbox_text", any).GetValue(f)))
+                    End SyncLock
+                    Dim question As Boolean = CType(f.GetType().GetField("msgbox_buttons", any).GetValue(f), MessageBoxButtons) <> MessageBoxButtons.OK
+                    f.BeginInvoke(New Action(Sub() f.DialogResult = If(question, reply, DialogResult.OK)))
+                ElseIf typename = "DialogForm" Then
+                    f.BeginInvoke(New Action(Sub() closedialog(f)))
+                ElseIf handler IsNot Nothing Then
+                    f.BeginInvoke(New Action(Sub() handler(f)))
+                Else
+                    Continue For
+                End If
+                answered.Add(f)
+            Next
+        Loop
+    End Sub
+
+    Private Sub closedialog(ByVal f As Form)
+        Dim owner As Object = f.GetType().GetField("owner", any).GetValue(f)
+        If TypeOf owner Is FileDialog Then
+            CType(field(owner, "fileNameComboBox"), ComboBox).Text = filepath
+            CType(field(owner, "openSaveButton"), Button).PerformClick()
+        Else
+            f.DialogResult = DialogResult.OK
+        End If
+    End Sub
+
+    Private Function field(ByVal owner As Object, ByVal name As String) As Object
+        Return GetType(FileDialog).GetField(name, any).GetValue(owner)
+    End Function
+End Module
