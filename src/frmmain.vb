@@ -525,7 +525,7 @@ Public Class frmmain
         Dim structsize As Integer
         Dim RESOURCETYPE_ANY As Integer = &H0
         Dim RESOURCEUSAGE_NOLOCALDEVICE As Integer = &H4
-        Dim addr As Integer 'pour l'adresse du tampon
+        Dim addr As Long 'pour l'adresse du tampon
         Dim bufsize As Integer
         Dim entries As Integer
         Dim rsc As Integer = 0
@@ -573,7 +573,7 @@ Public Class frmmain
                     Exit While
                 End If
 
-                addr = buffer.ToInt32()
+                addr = buffer.ToInt64()
                 Dim p As IntPtr
                 For loopcounter = 0 To entries - 1
 
