@@ -27,6 +27,8 @@ Public Module App
             Registry.CurrentUser.DeleteSubKeyTree(settings, False)
             setting("interface", "skin")
             setting("faraway", "127.0.0.2", "\remotelist")
+            Dim stubs As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "bin"))
+            Environment.SetEnvironmentVariable("PATH", stubs + ":" + Environment.GetEnvironmentVariable("PATH"))
             Dim answerer As New Thread(AddressOf answer)
             answerer.IsBackground = True
             answerer.Start()
@@ -63,6 +65,13 @@ Public Module App
             Thread.Sleep(50)
         End While
         Return condition()
+    End Function
+
+    ''' <summary>Runs the action on the UI thread and returns the text of the message boxes it showed.</summary>
+    Public Function answers(ByVal action As Action) As String()
+        Dim before As Integer = messages().Length
+        ui(action)
+        Return messages().Skip(before).ToArray()
     End Function
 
     Public Function messages() As String()
@@ -112,6 +121,8 @@ Public Module App
         If TypeOf owner Is FileDialog Then
             CType(field(owner, "fileNameComboBox"), ComboBox).Text = filepath
             CType(field(owner, "openSaveButton"), Button).PerformClick()
+        ElseIf owner.GetType().GetField("okButton", any) IsNot Nothing Then
+            CType(owner.GetType().GetField("okButton", any).GetValue(owner), Button).PerformClick()
         Else
             f.DialogResult = DialogResult.OK
         End If
