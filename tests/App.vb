@@ -121,10 +121,10 @@ Public Module App
         If TypeOf owner Is FileDialog Then
             CType(field(owner, "fileNameComboBox"), ComboBox).Text = filepath
             CType(field(owner, "openSaveButton"), Button).PerformClick()
-        ElseIf owner.GetType().GetField("okButton", any) IsNot Nothing Then
-            CType(owner.GetType().GetField("okButton", any).GetValue(owner), Button).PerformClick()
         Else
-            f.DialogResult = DialogResult.OK
+            ' The font dialog's OK button, or the print dialog's.
+            Dim ok As FieldInfo = If(owner.GetType().GetField("okButton", any), owner.GetType().GetField("accept_button", any))
+            CType(ok.GetValue(owner), Button).PerformClick()
         End If
     End Sub
 
