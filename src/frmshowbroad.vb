@@ -102,9 +102,9 @@ Public Class Frmshowbroad
         End If
         Try
             If TabControl1.SelectedIndex = 0 Then
-                RichTextBox1.SaveFile(filepath)
+                RichTextBox1.SaveFile(filepath, RichTextBoxStreamType.RichText)
             Else
-                RichTextBox2.SaveFile(filepath)
+                RichTextBox2.SaveFile(filepath, RichTextBoxStreamType.RichText)
             End If
             ' Opens the saved file with the program associated with its extension.
             Diagnostics.Process.Start(filepath)
