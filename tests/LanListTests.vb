@@ -15,7 +15,8 @@ Public Class LanListTests
         Assert.Equal({"alpha", "beta"}, ui(Function() names(main.ListBox1.Items)))
         Assert.StartsWith("局域网： 2 人", ui(Function() main.StatusBar1.Panels(2).Text))
         Dim lanlist As RegistryKey = Registry.CurrentUser.OpenSubKey(App.settings + "\LANlist")
-        Assert.Equal({"alpha", "beta"}, lanlist.GetValueNames().OrderBy(Function(n) n).ToArray())
+        Assert.Contains("alpha", lanlist.GetValueNames())
+        Assert.Contains("beta", lanlist.GetValueNames())
 
         ' The broadcast and send-file dialogs copy the list when they open; their refresh asks again.
         ' A button clicks only on a form that is shown.

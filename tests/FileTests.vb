@@ -1,0 +1,76 @@
+Public Class FileTests
+    Private ReadOnly main As frmmain = App.program()
+    Private ReadOnly inbox As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(inbox)
+        App.setting("filesavepath", inbox)
+    End Sub
+
+    Private Shared Function newfile(ByVal size As Integer) As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim bytes(size - 1) As Byte
+        Call New Random(size).NextBytes(bytes)
+        Dim file As String = Path.Combine(folder, "photo.bin")
+        IO.File.WriteAllBytes(file, bytes)
+        Return file
+    End Function
+
+    ''' <summary>Offers the file to the contact from the send-file dialog, as its licence check would open it.</summary>
+    Private Function offer(ByVal file As String, ByVal contact As String) As String()
+        Return answers(Sub()
+                           frmsendfile.defform.Show()
+                           frmsendfile.defform.Txtfilename.Text = file
+                           frmsendfile.defform.ComboBox1.Text = contact
+                           frmsendfile.defform.Button2.PerformClick()
+                           frmsendfile.defform.Close()
+                       End Sub)
+    End Function
+
+    <Fact>
+    Public Sub AcceptedFileArrivesWholeInTheReceiveFolder()
+        Dim file As String = newfile(20000)
+        Dim shows As Integer = 0
+        AddHandler main.ProgressBar1.VisibleChanged, Sub(s, e) If main.ProgressBar1.Visible Then shows += 1
+        offer(file, "localhost")
+        Assert.Contains("已经向 localhost 发出发送文件的邀请，请等待对方接受...", conversation())
+        Assert.True(waitfor(Function() conversation().Contains("文件已成功接收并保存在：" + inbox + "\photo.bin")), conversation())
+        Dim arrived As String = Path.Combine(inbox, "photo.bin")
+        Assert.Contains("localhost 要给你发送文件: photo.bin (19.53K)" + vbCr + "你要接收吗？", messages())
+        Assert.Equal(IO.File.ReadAllBytes(file), IO.File.ReadAllBytes(arrived))
+        Assert.True(waitfor(Function() conversation().Contains("文件已成功发送！")))
+        Assert.True(shows >= 1)
+        Assert.False(ui(Function() main.ProgressBar1.Visible))
+        ' "!endread!" and "!endsend!" close both sides' streams.
+        Assert.True(waitfor(Function() Not ui(Function() main.clientsend.Connected)))
+    End Sub
+
+    <Fact>
+    Public Sub RefusedFileIsReportedToTheSender()
+        App.reply = DialogResult.No
+        Try
+            offer(newfile(100), "localhost")
+            Assert.True(waitfor(Function() conversation().Contains("localhost 拒绝接收文件！")), conversation())
+        Finally
+            App.reply = DialogResult.Yes
+        End Try
+        Assert.Empty(Directory.GetFiles(inbox))
+    End Sub
+
+    <Fact>
+    Public Sub FileOfTheSameNameInTheReceiveFolderIsNotOverwritten()
+        IO.File.WriteAllText(Path.Combine(inbox, "photo.bin"), "kept")
+        offer(newfile(300), "localhost")
+        Assert.True(waitfor(Function() messages().Contains("文件 photo.bin 已经存在！")))
+        Assert.Equal("kept", IO.File.ReadAllText(Path.Combine(inbox, "photo.bin")))
+    End Sub
+
+    <Fact>
+    Public Sub OfferRefusesNoFileAMissingFileAndAContactThatCannotBeReached()
+        Assert.Equal({"你要传送什么文件？"}, offer("", "localhost"))
+        Dim missing As String() = offer(Path.Combine(inbox, "nothing.bin"), "localhost")
+        Assert.Equal("文件 " + Path.Combine(inbox, "nothing.bin") + " 不存在！", missing.Last())
+        Assert.Equal({"无法传送文件，无此联系人或联系人不在线!"}, offer(newfile(10), "no-such-host.invalid"))
+    End Sub
+End Class
