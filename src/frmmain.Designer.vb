@@ -51,7 +51,7 @@ Partial Class frmmain
     Friend WithEvents cntmnu2_viewinf As System.Windows.Forms.MenuItem
     Friend WithEvents cntmnu2_letter As System.Windows.Forms.MenuItem
     Friend WithEvents cntmnu2_sendphoto As System.Windows.Forms.MenuItem
-    Friend WithEvents StatusBar1 As System.Windows.Forms.StatusBar
+    Friend WithEvents StatusBar1 As mainstatusbar
     Friend WithEvents Menufenge3 As System.Windows.Forms.MenuItem
     Friend WithEvents Cntmnu2 As System.Windows.Forms.ContextMenu
     Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
@@ -70,7 +70,7 @@ Partial Class frmmain
     Friend WithEvents toolbaropen As System.Windows.Forms.ToolBarButton
     Friend WithEvents RTxtmessenge As conversationbox
     Friend WithEvents ToolBarsave As System.Windows.Forms.ToolBarButton
-    Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
+    Friend WithEvents ProgressBar1 As transferprogressbar
     Friend WithEvents ToolBarprint As System.Windows.Forms.ToolBarButton
     Friend WithEvents operation_send As System.Windows.Forms.MenuItem
     Friend WithEvents ToolBarfenge1 As System.Windows.Forms.ToolBarButton
@@ -181,7 +181,7 @@ Partial Class frmmain
         Me.cntmnu2_del = New System.Windows.Forms.MenuItem
         Me.Txtmessenge = New System.Windows.Forms.TextBox
         Me.Btnsendmsg = New System.Windows.Forms.Button
-        Me.StatusBar1 = New System.Windows.Forms.StatusBar
+        Me.StatusBar1 = New mainstatusbar
         Me.StatusBarPanel1 = New System.Windows.Forms.StatusBarPanel
         Me.StatusBarPanel2 = New System.Windows.Forms.StatusBarPanel
         Me.StatusBarPanel3 = New System.Windows.Forms.StatusBarPanel
@@ -202,7 +202,7 @@ Partial Class frmmain
         Me.PictureBox1 = New System.Windows.Forms.PictureBox
         Me.PrintDialog1 = New System.Windows.Forms.PrintDialog
         Me.PrintDocument1 = New System.Drawing.Printing.PrintDocument
-        Me.ProgressBar1 = New System.Windows.Forms.ProgressBar
+        Me.ProgressBar1 = New transferprogressbar
         Me.ToolBarButton1 = New System.Windows.Forms.ToolBarButton
         Me.Timer2 = New System.Windows.Forms.Timer(Me.components)
         Me.Panel4.SuspendLayout()

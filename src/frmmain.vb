@@ -236,7 +236,7 @@ Public Class frmmain
     End Sub
 
     Private Sub minimsizewindow()
-        defform.Hide()
+        Me.Hide()
         Timer2.Enabled = False
         NotifyIcon1.Icon = rsm.GetObject("iconshow")
         NotifyIcon1.Visible = True

@@ -21,27 +21,53 @@ Public Module App
     Private ReadOnly answered As New List(Of Form)
     Private ReadOnly any As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
 
-    ''' <summary>The main window, started with a clean settings key holding one remote contact, faraway at 127.0.0.2.</summary>
+    ''' <summary>
+    ''' The main window, started with a clean settings key that holds one remote contact, faraway at
+    ''' 127.0.0.2, and, written through the options dialog, the skin red, the LAN list refreshed at start
+    ''' (from the hosts file starthosts) and the window going to the notification area at Timer1's first
+    ''' tick; from there the tray menu brings it back.
+    ''' </summary>
     Public Function program() As frmmain
         If main Is Nothing Then
             Registry.CurrentUser.DeleteSubKeyTree(settings, False)
-            setting("interface", "skin")
             setting("faraway", "127.0.0.2", "\remotelist")
             Dim stubs As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "bin"))
             Environment.SetEnvironmentVariable("PATH", stubs + ":" + Environment.GetEnvironmentVariable("PATH"))
+            File.WriteAllText(starthosts, "192.0.2.7 starthost" + vbLf)
+            Environment.SetEnvironmentVariable("LANMSG_HOSTS", starthosts)
             Dim answerer As New Thread(AddressOf answer)
             answerer.IsBackground = True
             answerer.Start()
-            Dim uithread As New Thread(AddressOf mainmodule.Main)
+            Dim uithread As New Thread(AddressOf start)
             uithread.IsBackground = True
             uithread.SetApartmentState(ApartmentState.STA)
             uithread.Start()
-            Assert.True(waitfor(Function() Application.OpenForms.OfType(Of frmmain).Any(Function(f) f.Visible), 30))
+            Assert.True(waitfor(Function() Application.OpenForms.OfType(Of frmmain).Any(Function(f) f.IsHandleCreated), 30))
             main = Application.OpenForms.OfType(Of frmmain).First()
+            hiddenatstart = waitfor(Function() ui(Function() main.NotifyIcon1.Visible AndAlso Not main.Visible))
+            lanatstart = ui(Function() main.ListBox1.Items.Cast(Of String)().ToArray())
+            statusatstart = ui(Function() main.StatusBar1.Panels(2).Text)
             atstart = messages()
+            ui(Sub() main.conmnmainform.PerformClick())
+            Assert.True(waitfor(Function() ui(Function() main.Btnsendmsg.CanSelect)))
         End If
         Return main
     End Function
+
+    Public ReadOnly starthosts As String = Path.GetTempFileName()
+    Public hiddenatstart As Boolean
+    Public lanatstart As String()
+    Public statusatstart As String
+
+    Private Sub start()
+        Dim options As New frmoptions
+        options.Show()
+        options.Cmbinterface.Text = "red"
+        options.Chkautorefresh.Checked = True
+        options.Chkminimsize.Checked = True
+        options.Button1.PerformClick()
+        mainmodule.Main()
+    End Sub
 
     Public Sub setting(ByVal name As String, ByVal value As Object, Optional ByVal subkey As String = "")
         Dim reg As New operatereg
@@ -95,25 +121,33 @@ Public Module App
                 Continue Do
             End Try
             For Each f As Form In forms
-                If answered.Contains(f) OrElse TypeOf f Is frmmain OrElse Not f.IsHandleCreated OrElse Not f.Visible Then Continue For
-                Dim typename As String = f.GetType().Name
-                Dim handler As Action(Of Form) = onform
-                If typename = "MessageBoxForm" Then
-                    SyncLock shown
-                        shown.Add(CStr(f.GetType().GetField("msgbox_text", any).GetValue(f)))
-                    End SyncLock
-                    Dim question As Boolean = CType(f.GetType().GetField("msgbox_buttons", any).GetValue(f), MessageBoxButtons) <> MessageBoxButtons.OK
-                    f.BeginInvoke(New Action(Sub() f.DialogResult = If(question, reply, DialogResult.OK)))
-                ElseIf typename = "DialogForm" Then
-                    f.BeginInvoke(New Action(Sub() closedialog(f)))
-                ElseIf handler IsNot Nothing Then
-                    f.BeginInvoke(New Action(Sub() handler(f)))
-                Else
-                    Continue For
-                End If
-                answered.Add(f)
+                Try
+                    answerform(f)
+                Catch ex As InvalidOperationException
+                    ' The form closed while it was being answered.
+                End Try
             Next
         Loop
+    End Sub
+
+    Private Sub answerform(ByVal f As Form)
+        If answered.Contains(f) OrElse TypeOf f Is frmmain OrElse Not f.IsHandleCreated OrElse Not f.Visible Then Return
+        Dim typename As String = f.GetType().Name
+        Dim handler As Action(Of Form) = onform
+        If typename = "MessageBoxForm" Then
+            SyncLock shown
+                shown.Add(CStr(f.GetType().GetField("msgbox_text", any).GetValue(f)))
+            End SyncLock
+            Dim question As Boolean = CType(f.GetType().GetField("msgbox_buttons", any).GetValue(f), MessageBoxButtons) <> MessageBoxButtons.OK
+            f.BeginInvoke(New Action(Sub() f.DialogResult = If(question, reply, DialogResult.OK)))
+        ElseIf typename = "DialogForm" Then
+            f.BeginInvoke(New Action(Sub() closedialog(f)))
+        ElseIf handler IsNot Nothing Then
+            f.BeginInvoke(New Action(Sub() handler(f)))
+        Else
+            Return
+        End If
+        answered.Add(f)
     End Sub
 
     Private Sub closedialog(ByVal f As Form)

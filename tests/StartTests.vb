@@ -1,10 +1,15 @@
 Public Class StartTests
     <Fact>
-    Public Sub StartListsTheRemoteContactsAndShowsTheUnregisteredNotice()
+    Public Sub StartListsTheContactsAppliesTheOptionsAndShowsTheUnregisteredNotice()
         Dim main As frmmain = App.program()
         Assert.Equal({"faraway"}, ui(Function() main.ListBox2.Items.Cast(Of String)().ToArray()))
-        Assert.EndsWith("远程： 1 人", ui(Function() main.StatusBar1.Panels(2).Text))
         Assert.Contains("软件尚未注册，您将不能使用部分功能!", App.atstart)
+        ' The options of this start: the red skin loads without the error that resets it, the LAN
+        ' list is refreshed, and Timer1's first tick sends the window to the notification area.
+        Assert.DoesNotContain("加载自定义图片错误！将使用默认界面形式", App.atstart)
+        Assert.Equal({"starthost"}, App.lanatstart)
+        Assert.True(App.hiddenatstart)
+        Assert.Equal("局域网： 1 人   远程： 1 人", App.statusatstart)
     End Sub
 
     <Fact>

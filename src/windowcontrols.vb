@@ -1,0 +1,59 @@
+' Controls of frmmain that the listener and file threads change while the window's own thread uses
+' them too. Windows hands such calls to the window's thread itself; Mono runs them, painting
+' included, on the calling thread, where they lose text and corrupt memory. These hand them over.
+
+''' <summary>The conversation: text and colour set from another thread go to the window's thread.</summary>
+Public Class conversationbox
+    Inherits System.Windows.Forms.RichTextBox
+
+    Public Shadows Sub AppendText(ByVal text As String)
+        If InvokeRequired Then
+            Invoke(New Action(Of String)(AddressOf MyBase.AppendText), text)
+        Else
+            MyBase.AppendText(text)
+        End If
+    End Sub
+
+    Public Shadows Property SelectionColor() As Color
+        Get
+            Return MyBase.SelectionColor
+        End Get
+        Set(ByVal value As Color)
+            If InvokeRequired Then
+                Invoke(New Action(Of Color)(AddressOf setselectioncolor), value)
+            Else
+                MyBase.SelectionColor = value
+            End If
+        End Set
+    End Property
+
+    Private Sub setselectioncolor(ByVal value As Color)
+        MyBase.SelectionColor = value
+    End Sub
+End Class
+
+''' <summary>The file transfer's progress: a value set from another thread repaints on the window's thread.</summary>
+Public Class transferprogressbar
+    Inherits System.Windows.Forms.ProgressBar
+
+    Public Overrides Sub Refresh()
+        If InvokeRequired Then
+            Invoke(New Action(AddressOf MyBase.Refresh))
+        Else
+            MyBase.Refresh()
+        End If
+    End Sub
+End Class
+
+''' <summary>The status bar: a panel's text set from another thread repaints on the window's thread.</summary>
+Public Class mainstatusbar
+    Inherits System.Windows.Forms.StatusBar
+
+    Public Overrides Sub Refresh()
+        If InvokeRequired Then
+            Invoke(New Action(AddressOf MyBase.Refresh))
+        Else
+            MyBase.Refresh()
+        End If
+    End Sub
+End Class
