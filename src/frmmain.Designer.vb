@@ -555,6 +555,7 @@ Partial Class frmmain
         'ListBox2
         '
         Me.ListBox2.BackColor = System.Drawing.Color.AliceBlue
+        Me.ListBox2.ContextMenu = Me.Cntmnu2
         Me.ListBox2.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.ListBox2.HorizontalScrollbar = True
         Me.ListBox2.ItemHeight = 12
@@ -586,6 +587,7 @@ Partial Class frmmain
         'ListBox1
         '
         Me.ListBox1.BackColor = System.Drawing.Color.AliceBlue
+        Me.ListBox1.ContextMenu = Me.Cntmnu2
         Me.ListBox1.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.ListBox1.HorizontalScrollbar = True
         Me.ListBox1.ItemHeight = 12

@@ -205,7 +205,8 @@ Public Class frmmain
         End Try
         txbrush = New TextureBrush(img)
     End Sub
-    Private Sub loadremotelist()
+    Public Sub loadremotelist()
+        ListBox2.Items.Clear()
         Dim j As Int16
         Dim subkeyname As String
         subkeyname = "software\dorsazo\LAN Messenger\remotelist"
@@ -1524,18 +1525,47 @@ Public Class frmmain
     End Sub
 
     Private Sub cntmnu2_send_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cntmnu2_send.Click
-        Txtcontacter.Text = ListBox1.SelectedItem
+        Txtcontacter.Text = CType(Cntmnu2.SourceControl, ListBox).SelectedItem
         send()
     End Sub
 
     Private Sub cntmnu2_sendphoto_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cntmnu2_sendphoto.Click
-        Txtcontacter.Text = ListBox1.SelectedItem
+        Txtcontacter.Text = CType(Cntmnu2.SourceControl, ListBox).SelectedItem
         showsendfilewindow()
     End Sub
 
     Private Sub cntmnu2_letter_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cntmnu2_letter.Click
-        Txtcontacter.Text = ListBox1.SelectedItem
+        Txtcontacter.Text = CType(Cntmnu2.SourceControl, ListBox).SelectedItem
         usewinltrsvc()
+    End Sub
+
+    Private Sub cntmnu2_del_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cntmnu2_del.Click
+        deleteremotecontact(ListBox2.SelectedItem)
+    End Sub
+
+    Private Sub cntmnu2_viewinf_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cntmnu2_viewinf.Click
+        Dim contact As String = CType(Cntmnu2.SourceControl, ListBox).SelectedItem
+        Dim reg As New operatereg
+        reg.keyname = "software\dorsazo\LAN Messenger\remotelist"
+        Dim address As String
+        If reg.exist(contact) Then
+            address = reg.getreg(contact)
+        Else
+            Try
+                address = String.Join(" ", Array.ConvertAll(Dns.GetHostAddresses(contact), Function(a) a.ToString()))
+            Catch
+                address = "未知"
+            End Try
+        End If
+        MessageBox.Show("联系人：" + contact + vbCrLf + "IP地址：" + address, "详细资料", MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+    ' Deletes a remote contact from the remotelist key; the list and the status bar follow.
+    Public Sub deleteremotecontact(ByVal contact As String)
+        Dim rkey As RegistryKey = Registry.CurrentUser.CreateSubKey("software\dorsazo\LAN Messenger\remotelist")
+        rkey.DeleteValue(contact, False)
+        rkey.Close()
+        loadremotelist()
     End Sub
 
     Private Sub NotifyIcon1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles NotifyIcon1.DoubleClick
