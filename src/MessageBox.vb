@@ -10,11 +10,9 @@ Public NotInheritable Class MessageBox
             Optional ByVal icon As MessageBoxIcon = MessageBoxIcon.None, _
             Optional ByVal defaultbutton As MessageBoxDefaultButton = MessageBoxDefaultButton.Button1) As DialogResult
         Dim showbox As Func(Of DialogResult) = Function() System.Windows.Forms.MessageBox.Show(text, caption, buttons, icon, defaultbutton)
-        For Each main As frmmain In Application.OpenForms.OfType(Of frmmain)()
-            If main.InvokeRequired Then
-                Return CType(main.Invoke(showbox), DialogResult)
-            End If
-        Next
+        If Not mainwindow Is Nothing AndAlso mainwindow.InvokeRequired Then
+            Return CType(mainwindow.Invoke(showbox), DialogResult)
+        End If
         Return showbox()
     End Function
 End Class

@@ -42,8 +42,8 @@ Public Module App
             uithread.IsBackground = True
             uithread.SetApartmentState(ApartmentState.STA)
             uithread.Start()
-            Assert.True(waitfor(Function() Application.OpenForms.OfType(Of frmmain).Any(Function(f) f.IsHandleCreated), 30))
-            main = Application.OpenForms.OfType(Of frmmain).First()
+            Assert.True(waitfor(Function() mainmodule.mainwindow IsNot Nothing AndAlso mainmodule.mainwindow.IsHandleCreated, 30))
+            main = mainmodule.mainwindow
             hiddenatstart = waitfor(Function() ui(Function() main.NotifyIcon1.Visible AndAlso Not main.Visible))
             lanatstart = ui(Function() main.ListBox1.Items.Cast(Of String)().ToArray())
             statusatstart = ui(Function() main.StatusBar1.Panels(2).Text)

@@ -46,7 +46,7 @@ Public Class BroadcastTests
 
         ' The logs' viewer shows both logs on their tabs.
         ui(Sub() main.operation_brdlist.PerformClick())
-        Dim logs As Frmshowbroad = Application.OpenForms.OfType(Of Frmshowbroad)().Single()
+        Dim logs As Frmshowbroad = ui(Function() Application.OpenForms.OfType(Of Frmshowbroad)().Single())
         Assert.Contains("to everyone", ui(Function() logs.RichTextBox1.Text))
         Assert.Contains("广播人： localhost", ui(Function() logs.RichTextBox2.Text))
 

@@ -62,7 +62,7 @@ Public Class MessageTests
         conn.sendmessenge("while away", "localhost")
         Dim popup As Frmscroll = Nothing
         Assert.True(waitfor(Function()
-                                popup = Application.OpenForms.OfType(Of Frmscroll)().FirstOrDefault()
+                                popup = ui(Function() Application.OpenForms.OfType(Of Frmscroll)().FirstOrDefault())
                                 Return popup IsNot Nothing
                             End Function))
         Assert.Equal("localhost 说：" + vbCr + "while away", ui(Function() popup.Lblmsg.Text))
@@ -124,7 +124,7 @@ Public Class MessageTests
         Assert.Contains("a line to keep", saved)
 
         ui(Sub() main.file_open.PerformClick())
-        Dim record As Frmopenfile = Application.OpenForms.OfType(Of Frmopenfile)().Single()
+        Dim record As Frmopenfile = ui(Function() Application.OpenForms.OfType(Of Frmopenfile)().Single())
         Assert.Contains("a line to keep", ui(Function() record.RichTextBox1.Text))
         ui(Sub() record.Close())
     End Sub

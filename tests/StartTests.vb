@@ -21,9 +21,10 @@ Public Class StartTests
                main.Txtmessenge.Text = "hello over udp"
                main.Btnsendmsg.PerformClick()
            End Sub)
-        Assert.True(waitfor(Function() conversation().Contains("localhost 说：")), conversation() + "|" + ui(Function() main.Visible.ToString() + main.Enabled.ToString() + main.Btnsendmsg.CanSelect.ToString()) + "|" + String.Join("|", messages()))
+        ' Sent, and received by the program's own listener.
+        Assert.True(waitfor(Function() conversation().Split({"hello over udp"}, StringSplitOptions.None).Length = 3), conversation())
+        Assert.Contains("localhost 说：" + vbCr + "hello over udp", conversation())
         Assert.Contains(Environment.MachineName + " 说：", conversation())
-        Assert.Equal(2, conversation().Split({"hello over udp"}, StringSplitOptions.None).Length - 1)
         Assert.Equal("", ui(Function() main.Txtmessenge.Text))
     End Sub
 End Class
