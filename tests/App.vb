@@ -18,6 +18,7 @@ Public Module App
     Public filepath As String
     Public onform As Action(Of Form)
     Private main As frmmain
+    Private started As Boolean
     Private ReadOnly answered As New List(Of Form)
     Private ReadOnly any As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
 
@@ -28,7 +29,8 @@ Public Module App
     ''' tick; from there the tray menu brings it back.
     ''' </summary>
     Public Function program() As frmmain
-        If main Is Nothing Then
+        If Not started Then
+            started = True
             Registry.CurrentUser.DeleteSubKeyTree(settings, False)
             setting("faraway", "127.0.0.2", "\remotelist")
             Dim stubs As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "bin"))
@@ -51,6 +53,7 @@ Public Module App
             ui(Sub() main.conmnmainform.PerformClick())
             Assert.True(waitfor(Function() ui(Function() main.Btnsendmsg.CanSelect)))
         End If
+        Assert.NotNull(main)
         Return main
     End Function
 
