@@ -37,11 +37,7 @@ Public Class transferprogressbar
     Inherits System.Windows.Forms.ProgressBar
 
     Public Overrides Sub Refresh()
-        If InvokeRequired Then
-            Invoke(New Action(AddressOf MyBase.Refresh))
-        Else
-            MyBase.Refresh()
-        End If
+        onwindowthread(Me, AddressOf MyBase.Refresh)
     End Sub
 End Class
 
@@ -50,10 +46,16 @@ Public Class mainstatusbar
     Inherits System.Windows.Forms.StatusBar
 
     Public Overrides Sub Refresh()
-        If InvokeRequired Then
-            Invoke(New Action(AddressOf MyBase.Refresh))
-        Else
-            MyBase.Refresh()
-        End If
+        onwindowthread(Me, AddressOf MyBase.Refresh)
     End Sub
 End Class
+
+Module windowthread
+    Sub onwindowthread(ByVal control As Control, ByVal work As Action)
+        If control.InvokeRequired Then
+            control.Invoke(work)
+        Else
+            work()
+        End If
+    End Sub
+End Module
