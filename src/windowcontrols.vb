@@ -7,11 +7,7 @@ Public Class conversationbox
     Inherits System.Windows.Forms.RichTextBox
 
     Public Shadows Sub AppendText(ByVal text As String)
-        If InvokeRequired Then
-            Invoke(New Action(Of String)(AddressOf MyBase.AppendText), text)
-        Else
-            MyBase.AppendText(text)
-        End If
+        onwindowthread(Me, Sub() appendtextonthisthread(text))
     End Sub
 
     Public Shadows Property SelectionColor() As Color
@@ -19,13 +15,13 @@ Public Class conversationbox
             Return MyBase.SelectionColor
         End Get
         Set(ByVal value As Color)
-            If InvokeRequired Then
-                Invoke(New Action(Of Color)(AddressOf setselectioncolor), value)
-            Else
-                MyBase.SelectionColor = value
-            End If
+            onwindowthread(Me, Sub() setselectioncolor(value))
         End Set
     End Property
+
+    Private Sub appendtextonthisthread(ByVal text As String)
+        MyBase.AppendText(text)
+    End Sub
 
     Private Sub setselectioncolor(ByVal value As Color)
         MyBase.SelectionColor = value
