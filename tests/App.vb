@@ -87,6 +87,11 @@ Public Module App
         Return CType(main.Invoke(getter), T)
     End Function
 
+    ''' <summary>Raises an event the way the control itself does, through its own OnEvent method (a click on a label, the tray icon's double click, a timer's tick).</summary>
+    Public Sub raise(ByVal target As Object, ByVal onevent As String, ByVal e As EventArgs)
+        target.GetType().GetMethod(onevent, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, {e})
+    End Sub
+
     Public Function waitfor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 10) As Boolean
         Dim ends As Date = Date.Now.AddSeconds(seconds)
         While Date.Now < ends

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Text
 
 Public Class BroadcastTests
@@ -100,9 +99,9 @@ Public Class BroadcastTests
                      End Sub
         Try
             Dim shown As String() = answers(Sub()
-                                                GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main.Label3, {EventArgs.Empty})
+                                                raise(main.Label3, "OnClick", EventArgs.Empty)
                                                 main.operation_sendtoall.PerformClick()
-                                                GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main.ToolBar1, {New ToolBarButtonClickEventArgs(main.ToolBartoall)})
+                                                raise(main.ToolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(main.ToolBartoall))
                                                 main.conmnsendtoall.PerformClick()
                                             End Sub)
             Assert.Equal(Enumerable.Repeat("很抱歉，此功能目前不可用，因为您尚未进行注册!", 4), shown)

@@ -1,6 +1,5 @@
 Imports System.Drawing
 Imports System.Net
-Imports System.Reflection
 Imports Microsoft.Win32
 
 Public Class MessageTests
@@ -20,8 +19,7 @@ Public Class MessageTests
         ' The toolbar's send button (index 5) takes the same way.
         Assert.Equal({"没有可以发送的消息"}, answers(Sub()
                                                  write("localhost", "")
-                                                 Dim click As MethodInfo = GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic)
-                                                 click.Invoke(main.ToolBar1, {New ToolBarButtonClickEventArgs(main.ToolBarsend)})
+                                                 raise(main.ToolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(main.ToolBarsend))
                                              End Sub))
         Assert.Equal({"无法传送消息，无此联系人或联系人不在线!"}, answers(Sub()
                                                               write("no-such-host.invalid", "lost")
@@ -69,7 +67,7 @@ Public Class MessageTests
         Assert.True(ui(Function() main.Timer2.Enabled))
         Assert.True(ui(Function() main.NotifyIcon1.Visible))
         ' Clicking the pop-up brings the window back.
-        ui(Sub() GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(popup.Lblmsg, {EventArgs.Empty}))
+        ui(Sub() raise(popup.Lblmsg, "OnClick", EventArgs.Empty))
         Assert.True(ui(Function() main.Visible))
         Assert.False(ui(Function() main.NotifyIcon1.Visible))
         ui(Sub() popup.Close())

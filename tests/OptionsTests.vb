@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Public Class OptionsTests
     Private ReadOnly main As frmmain = App.program()
     Private ReadOnly reg As New operatereg
@@ -77,7 +75,7 @@ Public Class OptionsTests
             Assert.True(ui(Function() main.NotifyIcon1.Visible))
             Assert.Equal(0, notices)
             ' A double click on the tray icon brings the window back.
-            ui(Sub() GetType(NotifyIcon).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main.NotifyIcon1, {EventArgs.Empty}))
+            ui(Sub() raise(main.NotifyIcon1, "OnDoubleClick", EventArgs.Empty))
             Assert.True(ui(Function() main.Visible))
             Assert.False(ui(Function() main.NotifyIcon1.Visible))
 

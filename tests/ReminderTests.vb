@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Public Class ReminderTests
     Private ReadOnly main As frmmain = App.program()
 
@@ -14,7 +12,7 @@ Public Class ReminderTests
 
     ''' <summary>One tick of the main window's Timer1, as its interval ends.</summary>
     Private Function tick() As String()
-        Return answers(Sub() GetType(Timer).GetMethod("OnTick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main.Timer1, {EventArgs.Empty}))
+        Return answers(Sub() raise(main.Timer1, "OnTick", EventArgs.Empty))
     End Function
 
     <Fact>
