@@ -18,8 +18,19 @@ Public Class OptionsTests
 
     <Fact>
     Public Sub OptionsShowTheStoredValuesOkWritesThemAndCancelWritesNothing()
-        Dim folder As String = Path.GetTempPath().TrimEnd("/"c)
+        ' The picture that the picture button chooses, in a folder of this test's own.
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
         App.filepath = Path.Combine(folder, "picture.bmp")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "blank.bmp"), App.filepath)
+        Try
+            chooseandwrite(folder)
+        Finally
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    Private Sub chooseandwrite(ByVal folder As String)
         Dim shown As New List(Of Object)
         withform(main.set_option, Sub(f)
                                       Dim options As frmoptions = CType(f, frmoptions)
