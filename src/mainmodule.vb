@@ -6,6 +6,13 @@ Module mainmodule
 
     Public Sub Main()
         mainwindow = frmmain.defform
-        Application.Run(mainwindow)
+        ' Gone to the notification area during its start (minimsize): the loop runs without showing it,
+        ' and its handle is made for the listener's calls (Invoke) to its thread.
+        If mainwindow.NotifyIcon1.Visible Then
+            Dim handle As IntPtr = mainwindow.Handle
+            Application.Run()
+        Else
+            Application.Run(mainwindow)
+        End If
     End Sub
 End Module

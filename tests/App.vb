@@ -143,6 +143,8 @@ Public Module App
         Dim typename As String = f.GetType().Name
         Dim handler As Action(Of Form) = onform
         If typename = "MessageBoxForm" Then
+            ' The first box, the unregistered notice at the start, is answered after Timer1's first tick, as a person would.
+            If messages().Length = 0 Then Thread.Sleep(1500)
             SyncLock shown
                 shown.Add(CStr(f.GetType().GetField("msgbox_text", any).GetValue(f)))
             End SyncLock
