@@ -856,6 +856,8 @@ Public Class frmmain
                             End If
 
 
+                            ' Listening before "!accepted!" goes out, so that the sender's connection finds it.
+                            listener.Start()
                             If Not (listenthread Is Nothing) Then
                                 If listenthread.ThreadState = Threading.ThreadState.Running Then listenthread.Abort()
                                 listenthread = New Threading.Thread(AddressOf receivefile)
@@ -953,7 +955,6 @@ Public Class frmmain
         ProgressBar1.Visible = False
     End Sub
     Private Sub receivefile()
-        listener.Start()
         clientread = listener.AcceptTcpClient
         nsread = clientread.GetStream
         Dim buffer(buflenth - 1) As Byte
