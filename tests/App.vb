@@ -33,7 +33,7 @@ Public Module App
             started = True
             Registry.CurrentUser.DeleteSubKeyTree(settings, False)
             setting("faraway", "127.0.0.2", "\remotelist")
-            Dim stubs As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "bin"))
+            Dim stubs As String = Path.Combine(root, "stubs", "bin")
             Environment.SetEnvironmentVariable("PATH", stubs + ":" + Environment.GetEnvironmentVariable("PATH"))
             File.WriteAllText(starthosts, "192.0.2.7 starthost" + vbLf)
             Environment.SetEnvironmentVariable("LANMSG_HOSTS", starthosts)
@@ -71,6 +71,16 @@ Public Module App
         options.Button1.PerformClick()
         mainmodule.Main()
     End Sub
+
+    ''' <summary>A new, empty folder in the temp folder.</summary>
+    Public Function tempfolder() As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+
+    ''' <summary>The repository, four levels above the tests' output folder.</summary>
+    Public ReadOnly root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
 
     Public Sub setting(ByVal name As String, ByVal value As Object, Optional ByVal subkey As String = "")
         Dim reg As New operatereg

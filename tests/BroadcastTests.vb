@@ -3,12 +3,6 @@ Imports System.Text
 Public Class BroadcastTests
     Private ReadOnly main As frmmain = App.program()
 
-    Private Shared Function tempfolder() As String
-        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(folder)
-        Return folder
-    End Function
-
     <Fact>
     Public Sub BroadcastToLocalhostIsShownAndLoggedOnBothSidesAndSeenInTheLogs()
         Dim sent As String = tempfolder(), received As String = tempfolder()

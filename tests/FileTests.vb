@@ -1,15 +1,13 @@
 Public Class FileTests
     Private ReadOnly main As frmmain = App.program()
-    Private ReadOnly inbox As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+    Private ReadOnly inbox As String = tempfolder()
 
     Public Sub New()
-        Directory.CreateDirectory(inbox)
         App.setting("filesavepath", inbox)
     End Sub
 
     Private Shared Function newfile(ByVal size As Integer) As String
-        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(folder)
+        Dim folder As String = tempfolder()
         Dim bytes(size - 1) As Byte
         Call New Random(size).NextBytes(bytes)
         Dim file As String = Path.Combine(folder, "photo.bin")

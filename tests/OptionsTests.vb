@@ -19,10 +19,9 @@ Public Class OptionsTests
     <Fact>
     Public Sub OptionsShowTheStoredValuesOkWritesThemAndCancelWritesNothing()
         ' The picture that the picture button chooses, in a folder of this test's own.
-        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(folder)
+        Dim folder As String = tempfolder()
         App.filepath = Path.Combine(folder, "picture.bmp")
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "blank.bmp"), App.filepath)
+        File.Copy(Path.Combine(App.root, "src", "blank.bmp"), App.filepath)
         Try
             chooseandwrite(folder)
         Finally
