@@ -32,6 +32,9 @@ Public Module App
         If Not started Then
             started = True
             Registry.CurrentUser.DeleteSubKeyTree(settings, False)
+            ' Mono's file dialogs remember their last folder there; one that an earlier run removed sends them to a
+            ' Desktop folder that may not exist, where they refuse every file.
+            File.Delete(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), ".mono", "mwf_config"))
             setting("faraway", "127.0.0.2", "\remotelist")
             Dim stubs As String = Path.Combine(root, "stubs", "bin")
             Environment.SetEnvironmentVariable("PATH", stubs + ":" + Environment.GetEnvironmentVariable("PATH"))
