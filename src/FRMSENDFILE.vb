@@ -55,14 +55,15 @@ Public Class frmsendfile
         regi.keyname = "software\dorsazo\LAN Messenger\remotelist"
         If ComboBox1.Text = "" Then
             MessageBox.Show("你要给谁传送文件？", "LAN Messenger", MessageBoxButtons.OK, MessageBoxIcon.Question)
+            Exit Sub
         End If
         If Txtfilename.Text <> "" Then
             Dim mystream As System.IO.FileStream
             Dim myexc As Exception
             Try
                 ' The file is opened only to prove it opens and to read its length. FileMode.Open
-                ' throws if the file is missing.
-                mystream = New System.IO.FileStream(Txtfilename.Text, IO.FileMode.Open)
+                ' throws if the file is missing; reading alone serves a read-only file or one open elsewhere.
+                mystream = New System.IO.FileStream(Txtfilename.Text, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
             Catch myexc
                 MessageBox.Show(myexc.ToString)
                 MessageBox.Show("文件 " & Txtfilename.Text & " 不存在！", "LAN Messenger", MessageBoxButtons.OK, MessageBoxIcon.Error)

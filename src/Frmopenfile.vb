@@ -76,6 +76,7 @@ Public Class Frmopenfile
             ' Reset so the next Print starts again from the first character.
             _pos = 0
         End If
+        printfont.Dispose()
 
     End Sub
 End Class

@@ -70,6 +70,8 @@ Public Class Frmsendtoall
             MessageBox.Show("没有可以发送的消息", "LAN Messenger", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End If
+        ' Set once a contact has been sent to: the broadcast is then reported and logged once.
+        Dim sent As Boolean = False
         For i As Int16 = 0 To checkedlistbox1.Items.count - 1
             If checkedlistbox1.GetItemChecked(i) = True Then
                 Try
@@ -77,18 +79,7 @@ Public Class Frmsendtoall
                     ' The text goes out prefixed with "!broadcast!" and a "|" separator. The
                     ' target is the list item's display text.
                     conn.sendmessenge("!broadcast!" & "|" & Txtbrdmsg.Text, checkedlistbox1.Items(i).ToString)
-                    With frmmain.defform.RTxtmessenge
-                        .SelectionFont = New Font("宋体", 10)
-                        .SelectionColor = Color.Blue
-                        .AppendText("已完成广播！" & vbCrLf)
-                    End With
-                    Dim op As New operatereg
-                    op.keyname = "software\dorsazo\LAN Messenger"
-
-                    If CType(op.getreg("savebroad"), Boolean) = True Then
-                        writebroadcast(Txtbrdmsg.Text)
-                    End If
-                    Me.Close()
+                    sent = True
                 Catch
                     MessageBox.Show("无法传送消息给 " & checkedlistbox1.Items.Item(i).ToString & " " & ControlChars.NewLine & "无此联系人或联系人不在线!", "LAN Messenger", MessageBoxButtons.OK, MessageBoxIcon.Stop)
 
@@ -96,6 +87,20 @@ Public Class Frmsendtoall
 
             End If
         Next
+        If sent Then
+            With frmmain.defform.RTxtmessenge
+                .SelectionFont = New Font("宋体", 10)
+                .SelectionColor = Color.Blue
+                .AppendText("已完成广播！" & vbCrLf)
+            End With
+            Dim op As New operatereg
+            op.keyname = "software\dorsazo\LAN Messenger"
+
+            If CType(op.getreg("savebroad"), Boolean) = True Then
+                writebroadcast(Txtbrdmsg.Text)
+            End If
+            Me.Close()
+        End If
     End Sub
     Private Sub writebroadcast(ByVal message As String)
         Dim op As New operatereg

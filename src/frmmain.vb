@@ -462,6 +462,7 @@ Public Class frmmain
                 bmp2, e.Bounds.Left + 4, _
                 e.Bounds.Top + 4, _
                 SystemColors.InactiveCaptionText)
+            bmp2.Dispose()
 
             e.Graphics.DrawIcon(item_icon, _
                 e.Bounds.Left + 2, _
@@ -486,6 +487,7 @@ Public Class frmmain
                     bmp2, e.Bounds.Left + 2, _
                     e.Bounds.Top + 2, _
                     SystemColors.InactiveCaptionText)
+                bmp2.Dispose()
             End If
 
         End If
@@ -497,6 +499,7 @@ Public Class frmmain
             DrawItemState.Disabled) = DrawItemState.Disabled Then
             fill_brush = New SolidBrush(SystemColors.GrayText)
             e.Graphics.DrawString(itemtext(0), SystemInformation.MenuFont, fill_brush, textrect, fmt)
+            fill_brush.Dispose()
         Else
             e.Graphics.DrawString(itemtext(0), SystemInformation.MenuFont, SystemBrushes.ControlText, textrect, fmt)
         End If
@@ -839,8 +842,13 @@ Public Class frmmain
                 rec = server.Receive(repoint)
                 str = encode.GetString(rec)
                 tmparray = Split(str, "|", -1)
-                hostlistner = Dns.GetHostByAddress(repoint.Address)
-                hostname = hostlistner.HostName
+                Try
+                    hostlistner = Dns.GetHostByAddress(repoint.Address)
+                    hostname = hostlistner.HostName
+                Catch
+                    ' A sender with no name in DNS goes by its address.
+                    hostname = repoint.Address.ToString
+                End Try
                 Select Case tmparray(0)
                     Case "!invitation!"
                         filenamerec = tmparray(1)
@@ -878,7 +886,7 @@ Public Class frmmain
                         RTxtmessenge.SelectionColor = Color.Red
                         RTxtmessenge.AppendText(hostname + " 拒绝接收文件！" + vbCr)
                     Case "!broadcast!"
-                        defform.Focus()
+                        onwindowthread(Me, Sub() defform.Focus())
                         RTxtmessenge.AppendText(hostname + " 广播  说：" + vbCr)
                         RTxtmessenge.AppendText(tmparray(1) + vbCr)
                         Dim broadcast As String
@@ -914,7 +922,7 @@ Public Class frmmain
 #End Region
 
     Private Sub sendfile(ByVal address As IPAddress, ByVal str As String)
-        fssend = New FileStream(str, FileMode.Open)
+        fssend = New FileStream(str, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
 
         Dim retlen As Int16 = 0
         Dim buffer(buflenth - 1) As Byte
@@ -936,17 +944,20 @@ Public Class frmmain
                     ProgressBar1.Value = fssend.Position
 
                 Catch
+                    Throw
                 End Try
             End While
             Dim dlgclir As dlgshowprogressbar = AddressOf closeprogressbar
             Me.Invoke(dlgclir)
+            RTxtmessenge.AppendText("文件已成功发送！" + vbCrLf)
 
         Catch e As Exception
 
             MessageBox.Show(e.ToString)
+            Me.Invoke(New dlgshowprogressbar(AddressOf closeprogressbar))
+            fssend.Close()
         End Try
         StatusBar1.Panels(0).Text = "就绪"
-        RTxtmessenge.AppendText("文件已成功发送！" + vbCrLf)
     End Sub
     Private Sub showprogressbar()
         ProgressBar1.Visible = True
@@ -956,6 +967,8 @@ Public Class frmmain
     End Sub
     Private Sub receivefile()
         clientread = listener.AcceptTcpClient
+        ' The end notice goes back to this sender, whoever else's message comes in meanwhile.
+        Dim senderaddress As IPAddress = CType(clientread.Client.RemoteEndPoint, IPEndPoint).Address
         nsread = clientread.GetStream
         Dim buffer(buflenth - 1) As Byte
         Dim filesavename As String
@@ -964,6 +977,9 @@ Public Class frmmain
             fsread = New FileStream(filesavename, FileMode.CreateNew)
         Catch
             MessageBox.Show("文件 " + filenamerec + " 已经存在！", "LAN Messenger", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            nsread.Close()
+            clientread.Close()
+            listener.Stop()
             Exit Sub
         End Try
 
@@ -976,11 +992,14 @@ Public Class frmmain
         While fsread.Length <> CInt(filelenrec)
             Try
                 retlen = nsread.Read(buffer, 0, buffer.Length)
+                ' The sender has closed the connection.
+                If retlen = 0 Then Exit While
                 fsread.Write(buffer, 0, retlen)
                 ProgressBar1.Value = fsread.Length
 
             Catch e As Exception
                 MsgBox(e.ToString)
+                Exit While
             End Try
         End While
         Dim dlgclir As dlgshowprogressbar = AddressOf closeprogressbar
@@ -988,11 +1007,16 @@ Public Class frmmain
 
         Dim conn As New connection
 
-        conn.sendmessenge("!endread!", hostname)
+        conn.sendmessenge("!endread!", New IPEndPoint(senderaddress, 8000))
         StatusBar1.Panels(0).Text = "就绪"
         With RTxtmessenge
-            .SelectionColor = Color.Green
-            .AppendText("文件已成功接收并保存在：" + filesavename + vbCrLf)
+            If fsread.Length <> CInt(filelenrec) Then
+                .SelectionColor = Color.Red
+                .AppendText("文件接收未完成，对方已断开：" + filesavename + vbCrLf)
+            Else
+                .SelectionColor = Color.Green
+                .AppendText("文件已成功接收并保存在：" + filesavename + vbCrLf)
+            End If
         End With
 
         fsread.Close()
@@ -1580,10 +1604,12 @@ Public Class frmmain
     End Sub
 
     Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
-        If NotifyIcon1.Icon Is rsm.GetObject("iconshow") Then
-            NotifyIcon1.Icon = rsm.GetObject("iconclear")
+        ' Loaded once: each GetObject makes a new icon.
+        Static iconshow As Icon = rsm.GetObject("iconshow"), iconclear As Icon = rsm.GetObject("iconclear")
+        If NotifyIcon1.Icon Is iconshow Then
+            NotifyIcon1.Icon = iconclear
         Else
-            NotifyIcon1.Icon = rsm.GetObject("iconshow")
+            NotifyIcon1.Icon = iconshow
         End If
     End Sub
 

@@ -29,8 +29,13 @@ Public Class Frmscroll
         e.Graphics.DrawRectangle(Pens.BlueViolet, 2, 25, 144, 93)
     End Sub
     Public Sub scrollshow(ByVal msg As String)
+        ' Shown again while up: it starts over from its bottom edge, and stops holding or sliding down.
+        Timer2.Enabled = False
+        Timer3.Enabled = False
+        Dim bottom As Integer = Me.Bottom
         Me.Width = 148
         Me.Height = 0
+        Me.Top = bottom - Me.Height
         Me.Lblmsg.Text = msg
         Me.Show()
         Timer1.Enabled = True

@@ -11,7 +11,8 @@ Public Class BroadcastTests
         App.setting("saverecbroad", 1)
         App.setting("recbroadsavepath", received)
         Dim hosts As String = Path.GetTempFileName()
-        File.WriteAllText(hosts, "127.0.0.1 localhost" + vbLf)
+        ' Two contacts, both this program.
+        File.WriteAllText(hosts, "127.0.0.1 localhost 127.0.0.2" + vbLf)
         Environment.SetEnvironmentVariable("LANMSG_HOSTS", hosts)
         ' The dialog itself, as the licence check would open it: refresh, tick all, send.
         ui(Sub()
@@ -23,10 +24,11 @@ Public Class BroadcastTests
                dialog.Button1.PerformClick()
            End Sub)
         Environment.SetEnvironmentVariable("LANMSG_HOSTS", Nothing)
-        Assert.Contains("已完成广播！", conversation())
-        Assert.Contains(vbCrLf + "to everyone" + vbCrLf, File.ReadAllText(Path.Combine(sent, "broadcast.txt"), Encoding.Unicode))
+        ' One broadcast is reported and logged once, however many it went to.
+        Assert.Equal(2, conversation().Split({"已完成广播！"}, StringSplitOptions.None).Length)
+        Assert.Equal(2, File.ReadAllText(Path.Combine(sent, "broadcast.txt"), Encoding.Unicode).Split({vbCrLf + "to everyone" + vbCrLf}, StringSplitOptions.None).Length)
 
-        Assert.True(waitfor(Function() messages().Any(Function(m) m.Contains("to everyone"))), String.Join("|", messages()))
+        Assert.True(waitfor(Function() messages().Count(Function(m) m.Contains("to everyone")) = 2), String.Join("|", messages()))
         Assert.Contains("localhost 广播  说：" + vbCr + "to everyone", conversation())
         ' The notice shows before the record is written.
         Dim log As String = ""

@@ -1,3 +1,5 @@
+Imports System.Net.Sockets
+
 Public Class FileTests
     Private ReadOnly main As frmmain = App.program()
     Private ReadOnly inbox As String = tempfolder()
@@ -26,15 +28,28 @@ Public Class FileTests
                        End Sub)
     End Function
 
+    ''' <summary>Whether the program takes a connection on TCP 9105.</summary>
+    Private Shared Function listening() As Boolean
+        Try
+            Call New TcpClient("127.0.0.1", 9105).Close()
+            Return True
+        Catch
+            Return False
+        End Try
+    End Function
+
     <Fact>
     Public Sub AcceptedFileArrivesWholeInTheReceiveFolder()
         Dim file As String = newfile(20000)
         Dim shows As Integer = 0
         AddHandler main.ProgressBar1.VisibleChanged, Sub(s, e) If main.ProgressBar1.Visible Then shows += 1
+        ' Another program has the file open for writing meanwhile.
+        Dim other As New FileStream(file, FileMode.Open, FileAccess.ReadWrite, FileShare.Read)
         offer(file, "localhost")
         Assert.Contains("已经向 localhost 发出发送文件的邀请，请等待对方接受...", conversation())
         Assert.True(waitfor(Function() conversation().Contains("文件已成功接收并保存在：" + inbox + "\photo.bin")), conversation())
         Dim arrived As String = Path.Combine(inbox, "photo.bin")
+        other.Close()
         Assert.Contains("localhost 要给你发送文件: photo.bin (19.53K)" + vbCr + "你要接收吗？", messages())
         Assert.Equal(IO.File.ReadAllBytes(file), IO.File.ReadAllBytes(arrived))
         Assert.True(waitfor(Function() conversation().Contains("文件已成功发送！")))
@@ -62,6 +77,48 @@ Public Class FileTests
         offer(newfile(300), "localhost")
         Assert.True(waitfor(Function() messages().Contains("文件 photo.bin 已经存在！")))
         Assert.Equal("kept", IO.File.ReadAllText(Path.Combine(inbox, "photo.bin")))
+        Assert.True(waitfor(Function() Not listening()))
+    End Sub
+
+    <Fact>
+    Public Sub FileCutShortBySenderIsReportedUnfinished()
+        ' The program's own "!accepted!" finds no file to send; this test sends 100 of the 1000 bytes.
+        mainmodule.filename = Path.Combine(inbox, "absent.bin")
+        Call New connection().sendmessenge("!invitation!|cut.bin|1000", "localhost")
+        Assert.True(waitfor(AddressOf listening))
+        Dim sender As New TcpClient("127.0.0.1", 9105)
+        sender.GetStream().Write(New Byte(99) {}, 0, 100)
+        sender.Close()
+        Assert.True(waitfor(Function() conversation().Contains("文件接收未完成，对方已断开：" + inbox + "\cut.bin")), conversation())
+    End Sub
+
+    <Fact>
+    Public Sub FailedSendIsNotReportedAsSentAndLetsGoOfTheFile()
+        Dim sends As Func(Of Integer) = Function() conversation().Split({"文件已成功发送！"}, StringSplitOptions.None).Length
+        Dim before As Integer = sends()
+        mainmodule.filename = newfile(16 * 1024 * 1024)
+        Dim receiver As New TcpListener(Net.IPAddress.Loopback, 9105)
+        Assert.True(waitfor(Function()
+                                Try
+                                    receiver.Start()
+                                    Return True
+                                Catch
+                                    Return False
+                                End Try
+                            End Function))
+        ' The receiver breaks the connection at once, then nothing listens.
+        Dim boxes As Integer = messages().Length
+        Call New connection().sendmessenge("!accepted!", "localhost")
+        Dim taken As Socket = receiver.AcceptSocket()
+        taken.LingerState = New LingerOption(True, 0)
+        taken.Close()
+        Assert.True(waitfor(Function() messages().Length = boxes + 1))
+        receiver.Stop()
+        Call New connection().sendmessenge("!accepted!", "localhost")
+        Assert.True(waitfor(Function() messages().Length = boxes + 2))
+        Assert.All(messages().Skip(boxes), Sub(m) Assert.Contains("Exception", m))
+        Assert.Equal(before, sends())
+        Call New FileStream(mainmodule.filename, FileMode.Open, FileAccess.ReadWrite, FileShare.None, 4096, FileOptions.DeleteOnClose).Close()
     End Sub
 
     <Fact>

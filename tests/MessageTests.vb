@@ -66,6 +66,21 @@ Public Class MessageTests
         Assert.Equal("localhost 说：" + vbCr + "while away", ui(Function() popup.Lblmsg.Text))
         Assert.True(ui(Function() main.Timer2.Enabled))
         Assert.True(ui(Function() main.NotifyIcon1.Visible))
+        ' The tray icon takes turns between the same two icons.
+        ui(Sub() main.Timer2.Enabled = False)
+        Dim icons As New List(Of Icon)
+        For turn As Integer = 1 To 3
+            ui(Sub() raise(main.Timer2, "OnTick", EventArgs.Empty))
+            icons.Add(ui(Function() main.NotifyIcon1.Icon))
+        Next
+        Assert.NotSame(icons(0), icons(1))
+        Assert.Same(icons(0), icons(2))
+        ' A second message to the pop-up while it is up rises from the same place.
+        Assert.True(waitfor(Function() ui(Function() popup.Timer2.Enabled)))
+        Dim top As Integer = ui(Function() popup.Top)
+        ui(Sub() popup.scrollshow("again"))
+        Assert.True(waitfor(Function() ui(Function() Not popup.Timer1.Enabled)))
+        Assert.Equal(top, ui(Function() popup.Top))
         ' Clicking the pop-up brings the window back.
         ui(Sub() raise(popup.Lblmsg, "OnClick", EventArgs.Empty))
         Assert.True(ui(Function() main.Visible))
