@@ -28,10 +28,10 @@ Public Class FileTests
                        End Sub)
     End Function
 
-    ''' <summary>Whether the program takes a connection on TCP 9105.</summary>
-    Private Shared Function listening() As Boolean
+    ''' <summary>Whether the action runs without an exception.</summary>
+    Private Shared Function succeeds(ByVal action As Action) As Boolean
         Try
-            Call New TcpClient("127.0.0.1", 9105).Close()
+            action()
             Return True
         Catch
             Return False
@@ -77,7 +77,8 @@ Public Class FileTests
         offer(newfile(300), "localhost")
         Assert.True(waitfor(Function() messages().Contains("文件 photo.bin 已经存在！")))
         Assert.Equal("kept", IO.File.ReadAllText(Path.Combine(inbox, "photo.bin")))
-        Assert.True(waitfor(Function() Not listening()))
+        ' Nothing listens on TCP 9105 any more.
+        Assert.True(waitfor(Function() Not succeeds(Sub() Call New TcpClient("127.0.0.1", 9105).Close())))
     End Sub
 
     <Fact>
@@ -85,11 +86,12 @@ Public Class FileTests
         ' The program's own "!accepted!" finds no file to send; this test sends 100 of the 1000 bytes.
         mainmodule.filename = Path.Combine(inbox, "absent.bin")
         Call New connection().sendmessenge("!invitation!|cut.bin|1000", "localhost")
-        Assert.True(waitfor(AddressOf listening))
+        Assert.True(waitfor(Function() main.listener.Server.IsBound))
         Dim sender As New TcpClient("127.0.0.1", 9105)
         sender.GetStream().Write(New Byte(99) {}, 0, 100)
         sender.Close()
         Assert.True(waitfor(Function() conversation().Contains("文件接收未完成，对方已断开：" + inbox + "\cut.bin")), conversation())
+        Assert.True(waitfor(Function() New FileInfo(Path.Combine(inbox, "cut.bin")).Length = 100))
     End Sub
 
     <Fact>
@@ -98,25 +100,22 @@ Public Class FileTests
         Dim before As Integer = sends()
         mainmodule.filename = newfile(16 * 1024 * 1024)
         Dim receiver As New TcpListener(Net.IPAddress.Loopback, 9105)
-        Assert.True(waitfor(Function()
-                                Try
-                                    receiver.Start()
-                                    Return True
-                                Catch
-                                    Return False
-                                End Try
-                            End Function))
+        Assert.True(waitfor(Function() succeeds(AddressOf receiver.Start)))
         ' The receiver breaks the connection at once, then nothing listens.
         Dim boxes As Integer = messages().Length
         Call New connection().sendmessenge("!accepted!", "localhost")
+        Assert.True(waitfor(AddressOf receiver.Pending))
         Dim taken As Socket = receiver.AcceptSocket()
         taken.LingerState = New LingerOption(True, 0)
         taken.Close()
-        Assert.True(waitfor(Function() messages().Length = boxes + 1))
         receiver.Stop()
         Call New connection().sendmessenge("!accepted!", "localhost")
-        Assert.True(waitfor(Function() messages().Length = boxes + 2))
-        Assert.All(messages().Skip(boxes), Sub(m) Assert.Contains("Exception", m))
+        ' The listener handles one message at a time: once this one shows, both sends have ended.
+        Call New connection().sendmessenge("after the failures", "localhost")
+        Assert.True(waitfor(Function() conversation().Contains("after the failures")))
+        Dim shown As String() = messages().Skip(boxes).ToArray()
+        Assert.Contains(shown, Function(m) m.StartsWith("System.IO.IOException"))
+        Assert.Contains(shown, Function(m) m.StartsWith("System.Net.Sockets.SocketException"))
         Assert.Equal(before, sends())
         Call New FileStream(mainmodule.filename, FileMode.Open, FileAccess.ReadWrite, FileShare.None, 4096, FileOptions.DeleteOnClose).Close()
     End Sub
