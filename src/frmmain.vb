@@ -947,16 +947,16 @@ Public Class frmmain
                     Throw
                 End Try
             End While
-            Dim dlgclir As dlgshowprogressbar = AddressOf closeprogressbar
-            Me.Invoke(dlgclir)
             RTxtmessenge.AppendText("文件已成功发送！" + vbCrLf)
 
         Catch e As Exception
 
             MessageBox.Show(e.ToString)
-            Me.Invoke(New dlgshowprogressbar(AddressOf closeprogressbar))
             fssend.Close()
         End Try
+        ' Hidden whether the send ended or failed.
+        Dim dlgclir As dlgshowprogressbar = AddressOf closeprogressbar
+        Me.Invoke(dlgclir)
         StatusBar1.Panels(0).Text = "就绪"
     End Sub
     Private Sub showprogressbar()
