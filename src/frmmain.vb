@@ -952,9 +952,9 @@ Public Class frmmain
         Catch e As Exception
 
             MessageBox.Show(e.ToString)
-            fssend.Close()
         End Try
-        ' Hidden whether the send ended or failed.
+        ' The file is let go, and the bar hidden, whether the send ended or failed.
+        fssend.Close()
         Dim dlgclir As dlgshowprogressbar = AddressOf closeprogressbar
         Me.Invoke(dlgclir)
         StatusBar1.Panels(0).Text = "就绪"
