@@ -101,17 +101,16 @@ Public Class frmmain
         End Function
     End Class
 
-    Private Shared d As frmmain
+    Private Shared defaultInstance As frmmain
     Public Shared Property defform() As frmmain
         Get
-            Dim createnew As Boolean = True
-            If d Is Nothing OrElse d.IsDisposed = createnew Then
-                d = New frmmain()
+            If defaultInstance Is Nothing OrElse defaultInstance.IsDisposed Then
+                defaultInstance = New frmmain()
             End If
-            Return d
+            Return defaultInstance
         End Get
         Set(ByVal Value As frmmain)
-            d = Value
+            defaultInstance = Value
         End Set
     End Property
     Private Sub setxpstyle()
@@ -1125,8 +1124,7 @@ Public Class frmmain
     End Sub
 
     Private Sub file_close_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles file_close.Click
-        Dim OK As Boolean = True
-        If NotifyIcon1.Visible = OK Then NotifyIcon1.Visible = False
+        If NotifyIcon1.Visible Then NotifyIcon1.Visible = False
         End
     End Sub
 
@@ -1322,7 +1320,6 @@ Public Class frmmain
     Public setforclock As Boolean
     Public timepassed As Int16 = 0
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Dim OK As Boolean = True
         Dim reg As New operatereg
         reg.keyname = "software\dorsazo\LAN Messenger"
 
@@ -1336,7 +1333,7 @@ Public Class frmmain
             timeruseformsg = True
             Timer1.Interval = 60000
         Else
-            If setforclock = OK Then
+            If setforclock Then
                 If DateTime.Now.ToShortTimeString = timesetclock Then
                     dotimeendevent()
                 End If
