@@ -831,8 +831,8 @@ Public Class frmmain
         Dim encode As Encoding = Encoding.Unicode
         Dim repoint As System.Net.IPEndPoint
         Dim str As String
-        Dim tmparray() As String
-        Dim hostlistner As System.Net.IPHostEntry
+        Dim fields() As String
+        Dim hostentry As System.Net.IPHostEntry
         Dim proceed As Boolean = True
         Dim reg As New operatereg
         reg.keyname = "software\dorsazo\LAN Messenger\remotelist"
@@ -840,18 +840,18 @@ Public Class frmmain
             Try
                 rec = server.Receive(repoint)
                 str = encode.GetString(rec)
-                tmparray = Split(str, "|", -1)
+                fields = Split(str, "|", -1)
                 Try
-                    hostlistner = Dns.GetHostByAddress(repoint.Address)
-                    hostname = hostlistner.HostName
+                    hostentry = Dns.GetHostByAddress(repoint.Address)
+                    hostname = hostentry.HostName
                 Catch
                     ' A sender with no name in DNS goes by its address.
                     hostname = repoint.Address.ToString
                 End Try
-                Select Case tmparray(0)
+                Select Case fields(0)
                     Case "!invitation!"
-                        filenamerec = tmparray(1)
-                        filelenrec = tmparray(2).ToString
+                        filenamerec = fields(1)
+                        filelenrec = fields(2)
 
                         Dim msgchoose As DialogResult
                         msgchoose = MessageBox.Show(gethostname(repoint.Address.ToString, hostname) + " 要给你发送文件: " + filenamerec + " (" + getfilelen(filelenrec) + ")" + vbCr + "你要接收吗？", "邀请", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
@@ -887,12 +887,10 @@ Public Class frmmain
                     Case "!broadcast!"
                         onwindowthread(Me, Sub() defform.Focus())
                         RTxtmessenge.AppendText(hostname + " 广播  说：" + vbCr)
-                        RTxtmessenge.AppendText(tmparray(1) + vbCr)
-                        Dim broadcast As String
-                        broadcast = tmparray(1).ToString
+                        RTxtmessenge.AppendText(fields(1) + vbCr)
                         reg.keyname = "software\dorsazo\LAN Messenger"
                         If reg.getreg("saverecbroad") = 1 Then
-                            savemyrecbrdcast(hostname, broadcast)
+                            savemyrecbrdcast(hostname, fields(1))
                         End If
                     Case "!endread!"
                         closesendstream()
