@@ -755,8 +755,8 @@ Public Class frmmain
                     Case "!invitation!"
 
                     Case Else
-                        Dim threadshowmsgwindow1 As showmsgwindow1 = AddressOf showmsgwindow
-                        Me.Invoke(threadshowmsgwindow1)
+                        Dim threadshowmsgwindow As dlgshowmsgwindow = AddressOf showmsgwindow
+                        Me.Invoke(threadshowmsgwindow)
 
                 End Select
                 setupreceivecallback(sock)
@@ -901,7 +901,7 @@ Public Class frmmain
                         RTxtmessenge.AppendText(str + vbCr)
                         strtrans = gethostname(repoint.Address.ToString, hostname) + " 说：" + vbCr + str
                         If Me.Visible = False Then
-                            Dim threadshowmsgwindow As showmsgwindow1 = AddressOf showmsgwindow
+                            Dim threadshowmsgwindow As dlgshowmsgwindow = AddressOf showmsgwindow
                             Me.Invoke(threadshowmsgwindow)
                             Dim flic As flicker = AddressOf flickericon
                             Me.Invoke(flic)
@@ -952,8 +952,8 @@ Public Class frmmain
         End Try
         ' The file is let go, and the bar hidden, whether the send ended or failed.
         fssend.Close()
-        Dim dlgclir As dlgshowprogressbar = AddressOf closeprogressbar
-        Me.Invoke(dlgclir)
+        Dim dlgclosepbar As dlgcloseprogressbar = AddressOf closeprogressbar
+        Me.Invoke(dlgclosepbar)
         StatusBar1.Panels(0).Text = "就绪"
     End Sub
     Private Sub showprogressbar()
@@ -999,8 +999,8 @@ Public Class frmmain
                 Exit While
             End Try
         End While
-        Dim dlgclir As dlgshowprogressbar = AddressOf closeprogressbar
-        Me.Invoke(dlgclir)
+        Dim dlgclosepbar As dlgcloseprogressbar = AddressOf closeprogressbar
+        Me.Invoke(dlgclosepbar)
 
         Dim conn As New connection
 
@@ -1305,7 +1305,7 @@ Public Class frmmain
     End Sub
     Public Delegate Sub dlgshowprogressbar()
     Public Delegate Sub dlgcloseprogressbar()
-    Public Delegate Sub showmsgwindow1()
+    Public Delegate Sub dlgshowmsgwindow()
     Public Delegate Sub flicker()
     Private Sub dotimeendevent()
         MessageBox.Show(msg, "消息提醒", MessageBoxButtons.OK, MessageBoxIcon.Information)
