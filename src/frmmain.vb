@@ -19,7 +19,7 @@ Public Class frmmain
     Public txbrush As TextureBrush
     Public img As Bitmap
     Dim found As Boolean
-    Public padding As Int16 = 10
+    Public panelspacing As Int16 = 10
     Dim connection As New connection
     Dim filenamerec As String
     Dim filelenrec As String
@@ -1060,8 +1060,8 @@ Public Class frmmain
 
     Private Sub Panel1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel1.Resize
         Me.Invalidate()
-        Panel3.Top = Panel1.Top + Panel1.Height + padding
-        Label3.Top = Panel3.Top + Panel3.Height + padding
+        Panel3.Top = Panel1.Top + Panel1.Height + panelspacing
+        Label3.Top = Panel3.Top + Panel3.Height + panelspacing
     End Sub
 
     Private Sub Panel3_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel3.Paint
@@ -1089,12 +1089,12 @@ Public Class frmmain
 
     Private Sub Panel3_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel3.Resize
         Me.Invalidate()
-        Label3.Top = Panel3.Top + Panel3.Height + padding + 1
+        Label3.Top = Panel3.Top + Panel3.Height + panelspacing + 1
     End Sub
 
     Private Sub Label3_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label3.LocationChanged
         Panel2.Invalidate()
-        Label6.Top = Label3.Top + Label3.Height + padding + 1
+        Label6.Top = Label3.Top + Label3.Height + panelspacing + 1
     End Sub
 
     Private Sub Label6_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label6.LocationChanged
