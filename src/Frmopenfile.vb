@@ -17,39 +17,39 @@ Public Class Frmopenfile
 
         'the font used for printing
         Dim printfont As New Font("Microsoft Sans Serif", 10)
-        'lineCount stores the number of characters that fit on the page
-        Dim lineCount As Integer
+        'charsFit stores the number of characters that fit on the page
+        Dim charsFit As Integer
         Dim tempHeight As Integer
         'the total number of lines to print, this will take the height of the page in lines
         Dim linesTotal As Integer
-        Dim linesLengthTotal As Integer
-        Dim marginsY As Integer
-        Dim marginsLeft As Integer
-        Dim marginsX As Integer
-        Dim widthTemp As Integer
+        Dim printHeight As Integer
+        Dim marginTop As Integer
+        Dim marginLeft As Integer
+        Dim printWidth As Integer
+        Dim linesFilled As Integer
 
         'load values from Page Setup
         With Me.PrintDocument1.DefaultPageSettings
             'printable height
-            linesLengthTotal = .PaperSize.Height - .Margins.Top - .Margins.Bottom
+            printHeight = .PaperSize.Height - .Margins.Top - .Margins.Bottom
             'printable width
-            marginsX = .PaperSize.Width - .Margins.Left - .Margins.Right
-            marginsLeft = .Margins.Left
-            marginsY = .Margins.Top
+            printWidth = .PaperSize.Width - .Margins.Left - .Margins.Right
+            marginLeft = .Margins.Left
+            marginTop = .Margins.Top
         End With
 
-        'Swap the lineTotal and width if printing the page sideways.
+        'Swap the height and width if printing the page sideways.
         If Me.PrintDocument1.DefaultPageSettings.Landscape = True Then
-            tempHeight = linesLengthTotal
-            linesLengthTotal = marginsX
-            marginsX = tempHeight
+            tempHeight = printHeight
+            printHeight = printWidth
+            printWidth = tempHeight
         End If
 
         'Formula to determine number of lines that fit into each page
-        linesTotal = CInt(linesLengthTotal / printfont.Height)
+        linesTotal = CInt(printHeight / printfont.Height)
 
         'Printing area.
-        Dim Recto As New System.Drawing.RectangleF(marginsLeft, CSng(marginsY), marginsX, linesLengthTotal)
+        Dim printArea As New System.Drawing.RectangleF(marginLeft, marginTop, printWidth, printHeight)
 
         'formatting of text
         Dim strFmt As System.Drawing.StringFormat
@@ -59,13 +59,13 @@ Public Class Frmopenfile
 
         'MeasureString to get the number of characters that fit
         e.Graphics.MeasureString(Mid$(RichTextBox1.Text, _pos + 1), printfont, _
-                                   New SizeF(CSng(marginsX), linesLengthTotal), strFmt, lineCount, widthTemp)
+                                   New SizeF(printWidth, printHeight), strFmt, charsFit, linesFilled)
 
         'draw the string
-        e.Graphics.DrawString(Mid$(RichTextBox1.Text, _pos + 1), printfont, Brushes.Black, Recto, strFmt)
+        e.Graphics.DrawString(Mid$(RichTextBox1.Text, _pos + 1), printfont, Brushes.Black, printArea, strFmt)
 
         'increment _pos to index after last drawn character
-        _pos += lineCount
+        _pos += charsFit
 
         'if pos is less than the length of the RichTextBox1 string
         'more text to print so set HasMorePages to True

@@ -1349,7 +1349,7 @@ Public Class frmmain
             PrintDocument1.Print()
         End If
     End Sub
-    Dim f As Integer
+    Dim printoffset As Integer
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         ' Print RichTextBox contents with word wrap
         ' to PrintDocument
@@ -1393,17 +1393,17 @@ Public Class frmmain
         ' to define the print area on the page.
         Dim strfmt As StringFormat
         strfmt = New StringFormat(StringFormatFlags.LineLimit)
-        e.Graphics.MeasureString(Mid(RTxtmessenge.Text, f + 1), _
+        e.Graphics.MeasureString(Mid(RTxtmessenge.Text, printoffset + 1), _
          printfont, New SizeF(printwidth, printheight), strfmt, _
          numchars, numlines)
-        e.Graphics.DrawString(Mid(RTxtmessenge.Text, f + 1), printfont, _
+        e.Graphics.DrawString(Mid(RTxtmessenge.Text, printoffset + 1), printfont, _
          Brushes.Black, printrect, strfmt)
-        f = f + numchars
-        If f < RTxtmessenge.Text.Length Then
+        printoffset = printoffset + numchars
+        If printoffset < RTxtmessenge.Text.Length Then
             e.HasMorePages = True
         Else
             e.HasMorePages = False
-            f = 0
+            printoffset = 0
         End If
     End Sub
     Private Function gethostname(ByVal address As String, ByVal fallbackname As String)
