@@ -128,7 +128,7 @@ Public Class Frmshowbroad
         Dim i As Integer
 
         Dim PrintFont As Font = New Font("Microsoft Sans Serif", 10)
-        Dim PrintPageUnitperPage As RectangleF
+        Dim PrintArea As RectangleF
         Dim MarginX As Int32
         Dim MarginY As Int32
         Dim PageHeight As Int32
@@ -151,7 +151,7 @@ Public Class Frmshowbroad
             LinesFilledPerPage = PageHeight / PrintFont.Height
 
             With PrintDocument1.DefaultPageSettings
-                PrintPageUnitperPage = New RectangleF(MarginX, MarginY, PageWidth, PageHeight)
+                PrintArea = New RectangleF(MarginX, MarginY, PageWidth, PageHeight)
             End With
 
             If TabControl1.SelectedIndex = 0 Then
@@ -163,7 +163,7 @@ Public Class Frmshowbroad
                 ' start at offsets 0, 1200 and 2400.
                 e.Graphics.MeasureString(Mid(RichTextBox1.Text, OffsetPositionInStringToContinuePrinting + 1), PrintFont, New SizeF(PageWidth, PageHeight), textFormat, CharsFit, LinesFilledPerPage)
                 'Printing is performed here.
-                e.Graphics.DrawString(Mid(RichTextBox1.Text, OffsetPositionInStringToContinuePrinting + 1), PrintFont, Brushes.Black, PrintPageUnitperPage, textFormat)
+                e.Graphics.DrawString(Mid(RichTextBox1.Text, OffsetPositionInStringToContinuePrinting + 1), PrintFont, Brushes.Black, PrintArea, textFormat)
 
                 'When this method (PrintPage) exits, if 'HasMorePages' is True,
                 'it will be called again until the entire text is printed.
@@ -182,7 +182,7 @@ Public Class Frmshowbroad
                 Dim textFormat As StringFormat = New StringFormat(StringFormatFlags.LineLimit)
                 e.Graphics.MeasureString(Mid(RichTextBox2.Text, OffsetPositionInStringToContinuePrinting + 1), PrintFont, New SizeF(PageWidth, PageHeight), textFormat, CharsFit, LinesFilledPerPage)
                 'Printing is performed here.
-                e.Graphics.DrawString(Mid(RichTextBox2.Text, OffsetPositionInStringToContinuePrinting + 1), PrintFont, Brushes.Black, PrintPageUnitperPage, textFormat)
+                e.Graphics.DrawString(Mid(RichTextBox2.Text, OffsetPositionInStringToContinuePrinting + 1), PrintFont, Brushes.Black, PrintArea, textFormat)
 
                 'When this method (PrintPage) exits, if 'HasMorePages' is True,
                 'it will be called again until the entire text is printed.
@@ -205,9 +205,6 @@ Public Class Frmshowbroad
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         regopr.keyname = "software\dorsazo\LAN Messenger"
 
-        Dim logStr As String = " "
-        Dim encoding As System.Text.Encoding = System.Text.Encoding.Unicode
-        Dim logBytes As Byte() = encoding.GetBytes(logStr.ToCharArray)
         If TabControl1.SelectedIndex = 0 Then
             filepath = regopr.getreg("broadsavepath") + "\" + "broadcast.txt"
         Else
