@@ -31,7 +31,6 @@ Public Class frmsendfile
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim myStream As System.IO.Stream
         Dim fileDialog As New OpenFileDialog()
         With fileDialog
             .InitialDirectory = System.Environment.CurrentDirectory
@@ -43,9 +42,6 @@ Public Class frmsendfile
 
         If fileDialog.ShowDialog() = DialogResult.OK Then
             Me.Txtfilename.Text = fileDialog.FileName
-            If Not myStream Is Nothing Then
-                myStream.Close()
-            End If
         End If
     End Sub
 

@@ -63,8 +63,6 @@ Public Class Frmsendtoall
         broadcast()
     End Sub
     Private Sub broadcast()
-        Dim computername As String
-        computername = environment.MachineName
         ' Only an empty string is refused. Whitespace-only text is still sent.
         If Txtbrdmsg.Text = "" Then
             MessageBox.Show("没有可以发送的消息", "LAN Messenger", MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -126,10 +126,9 @@ Public Class frmmain
 
         Else
             Dim filenum As Object
-            Dim myfile As String = manifestfilename
 
             filenum = FreeFile()
-            FileOpen(filenum, myfile, OpenMode.Binary) ' Open file.
+            FileOpen(filenum, manifestfilename, OpenMode.Binary) ' Open file.
             FilePut(filenum, ("<?xml version='1.0' encoding='UTF-8' standalone='yes'?>" + Environment.NewLine))
             FilePut(filenum, ("<assembly xmlns='urn:schemas-microsoft-com:asm.v1' manifestVersion='1.0'>" + Environment.NewLine))
             FilePut(filenum, ("<assemblyIdentity version='1.0.0.0' processorArchitecture='X86' name='zx.exe' type='win32' />" + Environment.NewLine))
@@ -212,7 +211,7 @@ Public Class frmmain
         Dim rkey As RegistryKey
         rkey = Registry.CurrentUser.CreateSubKey(subkeyname)
         For j = 0 To rkey.GetValueNames.Length - 1
-            ListBox2.Items.Add(rkey.GetValueNames(j).ToString)
+            ListBox2.Items.Add(rkey.GetValueNames(j))
         Next
         refreshstatusbar()
     End Sub
@@ -328,7 +327,6 @@ Public Class frmmain
 
     End Function
     Private Sub showopenfiledialog()
-        Dim infile As System.IO.Stream
         Dim openfile As OpenFileDialog = New OpenFileDialog()
         With openfile
             .InitialDirectory = System.Environment.CurrentDirectory
@@ -342,13 +340,9 @@ Public Class frmmain
             frmopen = New Frmopenfile
             frmopen.RichTextBox1.LoadFile(openfile.FileName)
             frmopen.Show()
-            If Not (infile Is Nothing) Then
-                infile.Close()
-            End If
         End If
     End Sub
     Private Sub showsavefiledialog()
-        Dim outfile As System.IO.Stream
         Dim savefile As SaveFileDialog = New SaveFileDialog()
         With savefile
             .InitialDirectory = System.Environment.CurrentDirectory
@@ -361,9 +355,6 @@ Public Class frmmain
             RTxtmessenge.SaveFile(savefile.FileName, RichTextBoxStreamType.RichText)
 
             savefile.Dispose()
-            If Not (outfile Is Nothing) Then
-                outfile.Close()
-            End If
         End If
     End Sub
     Private Sub showbroadcastwindow()
@@ -732,8 +723,7 @@ Public Class frmmain
     Private Sub setupreceivecallback(ByVal sock As Socket)
         Try
             Dim callback As New AsyncCallback(AddressOf onreceivedata)
-            Dim state As Object = sock
-            sock.BeginReceiveFrom(bufferrec, 0, bufferrec.Length, SocketFlags.None, fromep, callback, state)
+            sock.BeginReceiveFrom(bufferrec, 0, bufferrec.Length, SocketFlags.None, fromep, callback, sock)
 
         Catch e As Exception
             MessageBox.Show(e.ToString)
@@ -749,9 +739,7 @@ Public Class frmmain
                 str = System.Text.Encoding.Unicode.GetString(bufferrec, 0, recvlen)
                 Dim splitstr() As String
                 splitstr = Split(str, "|", -1)
-                Dim tmp1 As String
-                tmp1 = splitstr(0).ToString
-                Select Case tmp1
+                Select Case splitstr(0)
                     Case "!invitation!"
 
                     Case Else
@@ -1355,7 +1343,6 @@ Public Class frmmain
         ' to PrintDocument
 
         Dim printfont As Font = New Font("Microsoft Sans Serif", 10)
-        Dim length As Int32     ' number of characters to process
         Dim numlines As Int32   ' number of lines in RTB
         Dim numchars As Int32   ' number of characters per line
 
@@ -1407,9 +1394,6 @@ Public Class frmmain
         End If
     End Sub
     Private Function gethostname(ByVal address As String, ByVal fallbackname As String)
-        Dim tmp As Object
-        Dim exist As Boolean = False
-
         Dim j As Int16
         Dim rkey As RegistryKey
         Dim subkeyname As String
@@ -1418,17 +1402,10 @@ Public Class frmmain
 
         For j = 0 To rkey.GetValueNames.Length - 1
             If rkey.GetValue(rkey.GetValueNames(j)) = address Then
-                tmp = rkey.GetValueNames(j)
-                Return tmp
+                Return rkey.GetValueNames(j)
             End If
         Next
-        If exist = False Then
-            tmp = fallbackname
-        Else
-
-        End If
-
-        Return tmp
+        Return fallbackname
     End Function
 
 
@@ -1458,7 +1435,7 @@ Public Class frmmain
     Private Function getfilelen(ByVal len As String) As String
         Dim retstr As String
         If CInt(len) > 1024 Or CInt(len) = 1024 Then
-            retstr = Format((CInt(len) / 1024), "###0.00").ToString + "K"
+            retstr = Format((CInt(len) / 1024), "###0.00") + "K"
 
         Else
             retstr = len + " 字节"
