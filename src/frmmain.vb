@@ -923,14 +923,9 @@ Public Class frmmain
             StatusBar1.Panels(0).Text = "正在发送文件..."
 
             While fssend.Length <> fssend.Position
-                Try
-                    retlen = fssend.Read(buffer, 0, buffer.Length)
-                    nssend.Write(buffer, 0, retlen)
-                    ProgressBar1.Value = fssend.Position
-
-                Catch
-                    Throw
-                End Try
+                retlen = fssend.Read(buffer, 0, buffer.Length)
+                nssend.Write(buffer, 0, retlen)
+                ProgressBar1.Value = fssend.Position
             End While
             RTxtmessenge.AppendText("文件已成功发送！" + vbCrLf)
 
