@@ -987,10 +987,11 @@ Public Class frmmain
 
         Dim conn As New connection
 
+        Dim receivedlength As Long = fsread.Length
         conn.sendmessenge("!endread!", New IPEndPoint(senderaddress, 8000))
         StatusBar1.Panels(0).Text = "就绪"
         With RTxtmessenge
-            If fsread.Length <> CInt(filelenrec) Then
+            If receivedlength <> CInt(filelenrec) Then
                 .SelectionColor = Color.Red
                 .AppendText("文件接收未完成，对方已断开：" + filesavename + vbCrLf)
             Else
