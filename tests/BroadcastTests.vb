@@ -30,12 +30,16 @@ Public Class BroadcastTests
 
         Assert.True(waitfor(Function() messages().Count(Function(m) m.Contains("to everyone")) = 2), String.Join("|", messages()))
         Assert.Contains("localhost 广播  说：" + vbCr + "to everyone", conversation())
-        ' The notice shows before the record is written.
+        ' The notices show before the records are written; a read is refused while the program holds the log.
         Dim log As String = ""
         Assert.True(waitfor(Function()
-                                log = File.ReadAllText(Path.Combine(received, "recbroadcast.txt"), Encoding.Unicode)
-                                Return log <> ""
-                            End Function))
+                                Try
+                                    log = File.ReadAllText(Path.Combine(received, "recbroadcast.txt"), Encoding.Unicode)
+                                Catch e As IOException
+                                    Return False
+                                End Try
+                                Return log.Split({"广播人： "}, StringSplitOptions.None).Length = 3
+                            End Function), log)
         Assert.StartsWith("广播人： localhost   ", log)
         Assert.Contains(vbCrLf + "to everyone" + vbCrLf, log)
 
