@@ -51,7 +51,10 @@ Public Class FileTests
         Dim arrived As String = Path.Combine(inbox, "photo.bin")
         other.Close()
         Assert.Contains("localhost 要给你发送文件: photo.bin (19.53K)" + vbCr + "你要接收吗？", messages())
-        Assert.Equal(IO.File.ReadAllBytes(file), IO.File.ReadAllBytes(arrived))
+        ' The program closes the file just after its report; a read is refused while it holds it.
+        Dim bytes As Byte() = Nothing
+        Assert.True(waitfor(Function() succeeds(Sub() bytes = IO.File.ReadAllBytes(arrived))))
+        Assert.Equal(IO.File.ReadAllBytes(file), bytes)
         Assert.True(waitfor(Function() conversation().Contains("文件已成功发送！")))
         Assert.True(shows >= 1)
         Assert.False(ui(Function() main.ProgressBar1.Visible))
