@@ -114,6 +114,16 @@ Public Module App
         Return condition()
     End Function
 
+    ''' <summary>Whether the action runs without an exception.</summary>
+    Public Function succeeds(ByVal action As Action) As Boolean
+        Try
+            action()
+            Return True
+        Catch
+            Return False
+        End Try
+    End Function
+
     ''' <summary>Runs the action on the UI thread and returns the text of the message boxes it showed.</summary>
     Public Function answers(ByVal action As Action) As String()
         Dim before As Integer = messages().Length

@@ -32,14 +32,8 @@ Public Class BroadcastTests
         Assert.Contains("localhost 广播  说：" + vbCr + "to everyone", conversation())
         ' The notices show before the records are written; a read is refused while the program holds the log.
         Dim log As String = ""
-        Assert.True(waitfor(Function()
-                                Try
-                                    log = File.ReadAllText(Path.Combine(received, "recbroadcast.txt"), Encoding.Unicode)
-                                Catch e As IOException
-                                    Return False
-                                End Try
-                                Return log.Split({"广播人： "}, StringSplitOptions.None).Length = 3
-                            End Function), log)
+        Assert.True(waitfor(Function() succeeds(Sub() log = File.ReadAllText(Path.Combine(received, "recbroadcast.txt"), Encoding.Unicode)) _
+                                AndAlso log.Split({"广播人： "}, StringSplitOptions.None).Length = 3), log)
         Assert.StartsWith("广播人： localhost   ", log)
         Assert.Contains(vbCrLf + "to everyone" + vbCrLf, log)
 

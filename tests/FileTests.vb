@@ -28,16 +28,6 @@ Public Class FileTests
                        End Sub)
     End Function
 
-    ''' <summary>Whether the action runs without an exception.</summary>
-    Private Shared Function succeeds(ByVal action As Action) As Boolean
-        Try
-            action()
-            Return True
-        Catch
-            Return False
-        End Try
-    End Function
-
     <Fact>
     Public Sub AcceptedFileArrivesWholeInTheReceiveFolder()
         Dim file As String = newfile(20000)
